@@ -7,14 +7,17 @@ Imports System.IO
 Public Class frmMain
     Dim readingErr As Boolean
     ''' <summary>
-    ''' readBinaryData sets readingErr when the dialog is cancelled or the header is wrong. Clearing
-    ''' txtFilename then makes dataReady return -1, which blocks the exports.
+    ''' readBinaryData sets readingErr when the dialog is cancelled or the header is wrong. When a read
+    ''' throws, the file is closed here. Either way, clearing txtFilename makes dataReady return -1,
+    ''' which blocks the exports.
     ''' </summary>
     Private Sub btnLoadData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoadData.Click
         Dim stationNum As Integer
         Try
             readBinaryData()
         Catch ex As Exception
+            FileClose()
+            txtFilename.Text = ""
             MessageBox.Show(ex.Message, "File Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try

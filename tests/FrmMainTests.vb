@@ -135,6 +135,16 @@ Public Class FrmMainTests
             Assert.Equal("", form.txtFilename.Text)
             Assert.Equal(-1, form.dataReady())
 
+            ' Cut inside dayTable: the read throws once the header has passed.
+            Dim cut As String = WriteDays()
+            File.WriteAllBytes(cut, File.ReadAllBytes(cut).Take(60).ToArray)
+            Answer("Open", cut)
+            Answer("OK")
+            form.btnLoadData.PerformClick()
+            Assert.Equal("File Error", dialogCaption)
+            Assert.Equal(-1, form.dataReady())
+            File.Open(cut, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+
             Answer("Open", WriteDays())
             form.btnLoadData.PerformClick()
             Assert.Equal(-2, form.dataReady())
