@@ -124,7 +124,7 @@ Public Class frmMain
         Dim endday As Integer
         Dim visitDate As DateTime
         Dim messageBuff As String
-        Dim stationNum As Integer
+        Dim dayOffset As Integer
         Dim index As Integer
         Dim stationIndex As Integer
         Dim timeSpanBuff As TimeSpan
@@ -143,19 +143,18 @@ Public Class frmMain
         EndDate = DatePickerEnd.Value
         timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
         endday = timeSpanBuff.Days
-        ' Here stationNum holds a day offset, not a station. Both startday and endday are
-        ' included.
-        For stationNum = startday To endday
-            visitDate = defines.beginOfYear.AddDays(stationNum)
+        ' Both startday and endday are included.
+        For dayOffset = startday To endday
+            visitDate = defines.beginOfYear.AddDays(dayOffset)
             fileWriter.Write(visitDate.ToString("M/d/yyyy"))
             For index = 0 To ckListSta.CheckedIndices.Count - 1
                 stationIndex = ckListSta.CheckedIndices(index)
                 ' Missing days are written as 0, so they cannot be told apart from real zero
                 ' counts.
-                If defines.dayTable(stationIndex, stationNum) = -1 Then
+                If defines.dayTable(stationIndex, dayOffset) = -1 Then
                     messageBuff = ",0"
                 Else
-                    messageBuff = "," + defines.dayTable(stationIndex, stationNum).ToString
+                    messageBuff = "," + defines.dayTable(stationIndex, dayOffset).ToString
                 End If
                 fileWriter.Write(messageBuff)
             Next
@@ -197,7 +196,7 @@ Public Class frmMain
         Dim fileName As String
         Dim messageBuff As String
         Dim index As Integer
-        Dim stationNum As Integer
+        Dim dayOffset As Integer
         Dim stationIndex As Integer
         Dim timeSpanBuff As TimeSpan
 
@@ -216,15 +215,15 @@ Public Class frmMain
         timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
         endday = timeSpanBuff.Days
 
-        For stationNum = startday To endday
-            visitDate = defines.beginOfYear.AddDays(stationNum)
+        For dayOffset = startday To endday
+            visitDate = defines.beginOfYear.AddDays(dayOffset)
             fileWriter.Write(visitDate.ToString("M/d/yyyy"))
             For index = 0 To ckListSta.CheckedIndices.Count - 1
                 stationIndex = ckListSta.CheckedIndices(index)
-                If defines.dayTable(stationIndex, stationNum) = -1 Then
+                If defines.dayTable(stationIndex, dayOffset) = -1 Then
                     messageBuff = ",0"
                 Else
-                    messageBuff = "," + defines.dayTable(stationIndex, stationNum).ToString
+                    messageBuff = "," + defines.dayTable(stationIndex, dayOffset).ToString
                 End If
                 fileWriter.Write(messageBuff)
             Next
@@ -275,7 +274,7 @@ Public Class frmMain
         arrLineColors(5) = Color.HotPink
 
         Dim index As Integer
-        Dim stationNum As Integer
+        Dim dayOffset As Integer
         ' Sized for all checked stations, but only the first selectedStationCount entries are
         ' filled.
         Dim seriesBuff(ckListSta.CheckedItems.Count - 1)
@@ -309,15 +308,15 @@ Public Class frmMain
         timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
         endday = timeSpanBuff.Days
         Dim seletedStationIndex As Integer
-        For stationNum = startday To endday
-            visitDate = defines.beginOfYear.AddDays(stationNum)
+        For dayOffset = startday To endday
+            visitDate = defines.beginOfYear.AddDays(dayOffset)
             For index = 0 To selectedStationCount - 1
                 seletedStationIndex = ckListSta.CheckedIndices(index)
-                If defines.dayTable(seletedStationIndex, stationNum) = -1 Then
+                If defines.dayTable(seletedStationIndex, dayOffset) = -1 Then
                     ' Missing days are plotted as 0, not as gaps.
                     frmGraph.TChart1.Series(index).Add(visitDate, 0)
                 Else
-                    frmGraph.TChart1.Series(index).Add(visitDate, defines.dayTable(seletedStationIndex, stationNum))
+                    frmGraph.TChart1.Series(index).Add(visitDate, defines.dayTable(seletedStationIndex, dayOffset))
                 End If
             Next
         Next
@@ -350,7 +349,7 @@ Public Class frmMain
         Dim fileName As String
         Dim timeSpanBuff As TimeSpan
         Dim stationIndex As Integer
-        Dim stationNum As Integer
+        Dim dayOffset As Integer
         ' Long holds the sum over the whole range.
         Dim volume As Long
         Dim ValidDayCount As Integer
@@ -371,9 +370,9 @@ Public Class frmMain
             selStationLocIndex = ckListSta.CheckedIndices(stationIndex)
             volume = 0
             ValidDayCount = 0
-            For stationNum = startday To endday
-                If defines.dayTable(selStationLocIndex, stationNum) <> -1 Then
-                    volume = volume + defines.dayTable(selStationLocIndex, stationNum)
+            For dayOffset = startday To endday
+                If defines.dayTable(selStationLocIndex, dayOffset) <> -1 Then
+                    volume = volume + defines.dayTable(selStationLocIndex, dayOffset)
                     ValidDayCount = ValidDayCount + 1
                 End If
             Next
