@@ -44,7 +44,6 @@ Public Class frmMain
     ''' layout.
     ''' </summary>
     Private Sub readBinaryData()
-        Dim stationNum As Integer
         Dim flagNum As Integer
         Dim FileName As String '*.days
 
@@ -250,7 +249,6 @@ Public Class frmMain
         End Select
 
         Dim frmGraph As New frmGraph
-        Dim seriesIndex As Integer
         ' Series are cleared first, so Series(index) matches position index among the checked
         ' stations.
         frmGraph.TChart1.Chart.Series.Clear()
