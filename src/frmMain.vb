@@ -305,16 +305,16 @@ Public Class frmMain
         startday = timeSpanBuff.Days
         timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
         endday = timeSpanBuff.Days
-        Dim seletedStationIndex As Integer
+        Dim selectedStationIndex As Integer
         For dayOffset = startday To endday
             visitDate = defines.beginOfYear.AddDays(dayOffset)
             For index = 0 To selectedStationCount - 1
-                seletedStationIndex = ckListSta.CheckedIndices(index)
-                If defines.dayTable(seletedStationIndex, dayOffset) = -1 Then
+                selectedStationIndex = ckListSta.CheckedIndices(index)
+                If defines.dayTable(selectedStationIndex, dayOffset) = -1 Then
                     ' Missing days are plotted as 0, not as gaps.
                     frmGraph.TChart1.Series(index).Add(visitDate, 0)
                 Else
-                    frmGraph.TChart1.Series(index).Add(visitDate, defines.dayTable(seletedStationIndex, dayOffset))
+                    frmGraph.TChart1.Series(index).Add(visitDate, defines.dayTable(selectedStationIndex, dayOffset))
                 End If
             Next
         Next
