@@ -260,7 +260,7 @@ Public Class frmMain
         frmGraph.TChart1.Axes.Bottom.Title.Caption = "Date"
         frmGraph.TChart1.Axes.Bottom.Labels.DateTimeFormat = "M/d"
         frmGraph.TChart1.Legend.CheckBoxes = True
-        CType(frmGraph.TChart1.Chart.Header, Steema.TeeChart.Drawing.TextShape).Text = "Daily Volume"
+        frmGraph.TChart1.Chart.Header.Text = "Daily Volume"
 
         ' Six colours set the chart's limit. Only the first six checked stations are plotted.
         Dim arrLineColors(5) As System.Drawing.Color
@@ -275,7 +275,7 @@ Public Class frmMain
         Dim dayOffset As Integer
         ' Sized for all checked stations, but only the first selectedStationCount entries are
         ' filled.
-        Dim seriesBuff(ckListSta.CheckedItems.Count - 1)
+        Dim seriesBuff(ckListSta.CheckedItems.Count - 1) As Steema.TeeChart.Styles.FastLine
         Dim selectedStationCount As Integer
         If ckListSta.CheckedItems.Count > 6 Then
             selectedStationCount = 6
@@ -284,10 +284,10 @@ Public Class frmMain
         End If
         For index = 0 To selectedStationCount - 1
             seriesBuff(index) = New Steema.TeeChart.Styles.FastLine(frmGraph.TChart1.Chart)
-            CType(seriesBuff(index), Steema.TeeChart.Styles.FastLine).Title = ckListSta.CheckedItems(index)
-            CType(seriesBuff(index), Steema.TeeChart.Styles.FastLine).LinePen.Width = 1
-            CType(seriesBuff(index), Steema.TeeChart.Styles.FastLine).Color = arrLineColors(index)
-            CType(seriesBuff(index), Steema.TeeChart.Styles.FastLine).TreatNulls = Steema.TeeChart.Styles.TreatNullsStyle.DoNotPaint
+            seriesBuff(index).Title = ckListSta.CheckedItems(index)
+            seriesBuff(index).LinePen.Width = 1
+            seriesBuff(index).Color = arrLineColors(index)
+            seriesBuff(index).TreatNulls = Steema.TeeChart.Styles.TreatNullsStyle.DoNotPaint
         Next
 
         For index = 0 To selectedStationCount - 1
