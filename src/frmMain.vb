@@ -126,7 +126,6 @@ Public Class frmMain
         Dim dayOffset As Integer
         Dim index As Integer
         Dim stationIndex As Integer
-        Dim timeSpanBuff As TimeSpan
 
         Dim fileWriter As New StreamWriter(Application.StartupPath + "\Data\DailyVol.txt")
         fileWriter.Write("Date")
@@ -137,11 +136,9 @@ Public Class frmMain
         StartDate = DatePickerStart.Value
         ' Day offset from the file's first day. For example, with beginOfYear on Jan 1 and
         ' StartDate on Jan 3, startday is 2.
-        timeSpanBuff = StartDate.Subtract(defines.beginOfYear)
-        startday = timeSpanBuff.Days
+        startday = StartDate.Subtract(defines.beginOfYear).Days
         EndDate = DatePickerEnd.Value
-        timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
-        endday = timeSpanBuff.Days
+        endday = EndDate.Subtract(defines.beginOfYear).Days
         ' Both startday and endday are included.
         For dayOffset = startday To endday
             visitDate = defines.beginOfYear.AddDays(dayOffset)
@@ -197,7 +194,6 @@ Public Class frmMain
         Dim index As Integer
         Dim dayOffset As Integer
         Dim stationIndex As Integer
-        Dim timeSpanBuff As TimeSpan
 
         Dim fileWriter As New StreamWriter(Application.StartupPath + "\Data\DailyVol.csv")
 
@@ -208,11 +204,9 @@ Public Class frmMain
         fileWriter.WriteLine()
 
         StartDate = DatePickerStart.Value
-        timeSpanBuff = StartDate.Subtract(defines.beginOfYear)
-        startday = timeSpanBuff.Days
+        startday = StartDate.Subtract(defines.beginOfYear).Days
         EndDate = DatePickerEnd.Value
-        timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
-        endday = timeSpanBuff.Days
+        endday = EndDate.Subtract(defines.beginOfYear).Days
 
         For dayOffset = startday To endday
             visitDate = defines.beginOfYear.AddDays(dayOffset)
@@ -298,13 +292,10 @@ Public Class frmMain
         Dim startday As Integer
         Dim endday As Integer
         Dim visitDate As DateTime
-        Dim timeSpanBuff As TimeSpan
         StartDate = DatePickerStart.Value
         EndDate = DatePickerEnd.Value
-        timeSpanBuff = StartDate.Subtract(defines.beginOfYear)
-        startday = timeSpanBuff.Days
-        timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
-        endday = timeSpanBuff.Days
+        startday = StartDate.Subtract(defines.beginOfYear).Days
+        endday = EndDate.Subtract(defines.beginOfYear).Days
         Dim selectedStationIndex As Integer
         For dayOffset = startday To endday
             visitDate = defines.beginOfYear.AddDays(dayOffset)
@@ -345,7 +336,6 @@ Public Class frmMain
         Dim startday As Integer
         Dim endday As Integer
         Dim fileName As String
-        Dim timeSpanBuff As TimeSpan
         Dim stationIndex As Integer
         Dim dayOffset As Integer
         ' Long holds the sum over the whole range.
@@ -358,10 +348,8 @@ Public Class frmMain
         EndDate = DatePickerEnd.Value
         fileWriter.WriteLine("Period: " + StartDate.ToString("M/d/yyyy") + " - " + EndDate.ToString("M/d/yyyy"))
         fileWriter.WriteLine("Station,AADT,ValidDays")
-        timeSpanBuff = StartDate.Subtract(defines.beginOfYear)
-        startday = timeSpanBuff.Days
-        timeSpanBuff = EndDate.Subtract(defines.beginOfYear)
-        endday = timeSpanBuff.Days
+        startday = StartDate.Subtract(defines.beginOfYear).Days
+        endday = EndDate.Subtract(defines.beginOfYear).Days
 
         For stationIndex = 0 To ckListSta.CheckedIndices.Count - 1
             fileWriter.Write(ckListSta.CheckedItems(stationIndex))
