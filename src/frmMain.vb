@@ -104,8 +104,7 @@ Public Class frmMain
     ''' the CheckedIndices order used for the values.
     ''' </summary>
     Private Sub btnCSV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCSV.Click
-        Dim available As Integer = dataReady()
-        Select Case available
+        Select Case dataReady()
             Case -1
                 MessageBox.Show("Data file was not loaded.")
                 Exit Sub
@@ -171,8 +170,7 @@ Public Class frmMain
     ''' registered for .csv files.
     ''' </summary>
     Private Sub btnExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExcel.Click
-        Dim available As Integer = dataReady()
-        Select Case available
+        Select Case dataReady()
             Case -1
                 MessageBox.Show("Data file was not loaded.")
                 Exit Sub
@@ -229,8 +227,7 @@ Public Class frmMain
     End Sub
 
     Private Sub btnGraph_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGraph.Click
-        Dim available As Integer = dataReady()
-        Select Case available
+        Select Case dataReady()
             Case -1
                 MessageBox.Show("Data file was not loaded.")
                 Exit Sub
@@ -318,8 +315,7 @@ Public Class frmMain
     ''' give 2200 / 2 = 1100 with ValidDayCount 2.
     ''' </summary>
     Private Sub btnAverage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAverage.Click
-        Dim available As Integer = dataReady()
-        Select Case available
+        Select Case dataReady()
             Case -1
                 MessageBox.Show("Data file was not loaded.")
                 Exit Sub
@@ -391,11 +387,7 @@ Public Class frmMain
             dataReady = -2
             Exit Function 'selected station is not specified
         End If
-        Dim stdate As DateTime
-        Dim enddate As DateTime
-        stdate = DatePickerStart.Value
-        enddate = DatePickerEnd.Value
-        If stdate > enddate Then
+        If DatePickerStart.Value > DatePickerEnd.Value Then
             dataReady = -3
             Exit Function 'end date is less than start date
         End If
